@@ -471,14 +471,30 @@ Public Class Form1
     '* Functoon : Test hart_SetZeroCal 
     '*********************************************************************************
     Private Sub btnSetZeroCal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetZeroCal.Click
-
+        Dim ch As Byte
+        ' Fixed at channel 0, like btnClrChHLVal_Click.
+        ch = 0
+        ret = WELNERIO.HTIO_SDK.hart_SetZeroCal(hPort, iAddr, ch, ichksum, iTimeout)
+        If ret <> 0 Then
+            Show_CmdStatus("hart_SetZeroCal NG (ErrCode=" + ret.ToString + ")")
+        Else
+            Show_CmdStatus("hart_SetZeroCal OK (CH=" + ch.ToString + ")")
+        End If
     End Sub
 
     '*********************************************************************************
     '* Functoon : Test hart_SetFullCal hart_SetFullCal
     '*********************************************************************************
     Private Sub btnSetFullCal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetFullCal.Click
-
+        Dim ch As Byte
+        ' Fixed at channel 0, like btnClrChHLVal_Click.
+        ch = 0
+        ret = WELNERIO.HTIO_SDK.hart_SetFullCal(hPort, iAddr, ch, ichksum, iTimeout)
+        If ret <> 0 Then
+            Show_CmdStatus("hart_SetFullCal NG (ErrCode=" + ret.ToString + ")")
+        Else
+            Show_CmdStatus("hart_SetFullCal OK (CH=" + ch.ToString + ")")
+        End If
     End Sub
     '*********************************************************************************
     '* Functoon : Test hart_ClrAllChHLVal

@@ -102,6 +102,12 @@ public class Form1 : System.Windows.Forms.Form
 			InitializeComponent();
 		}
 
+		[STAThread]
+		static void Main()
+		{
+			Application.Run(new Form1());
+		}
+
 		/// <summary>
 		/// Clean up any resources being used.
 		/// </summary>
