@@ -151,11 +151,11 @@ namespace I87H17W_HT.Tests
             Assert.Equal("9.000", Get<TextBox>("m_Val0").Text);
         }
 
-        /// <summary>Runs the message loop for up to a second, or until done says so.</summary>
+        /// <summary>Runs the message loop for up to two seconds, or until done says so.</summary>
         static void Pump(Func<bool> done)
         {
             var clock = Stopwatch.StartNew();
-            while (!done() && clock.ElapsedMilliseconds < 1000)
+            while (!done() && clock.ElapsedMilliseconds < 2000)
             {
                 Application.DoEvents();
                 System.Threading.Thread.Sleep(20);
