@@ -276,12 +276,13 @@ int hart_Send(port_t port, short addr, HTSendFrame *frame, unsigned char ch, sho
 int hart_Recv(port_t port, short addr, HTRecvFrame *frame, unsigned char ch, short checksum, unsigned short timeout)
 {
     int r = ch < CHANNELS ? reach(port, addr, checksum) : para_mismatch_er;
-    HTSendFrame *q = &mod.request[ch];
+    HTSendFrame *q;
     short n;
 
     if (r != NOERR) return r;
     if (!mod.sent[ch]) return timeout_er;
     mod.sent[ch] = 0;
+    q = &mod.request[ch];
     n = file.hart_len[q->cmd];
     frame->preamble = q->preamble;
     frame->delimeter = q->delimeter | 0x04;
