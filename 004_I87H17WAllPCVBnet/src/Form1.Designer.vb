@@ -10,6 +10,11 @@ Partial Class Form1
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
+        ' A port left open when the form closes is closed with it.
+        If hPort <> IntPtr.Zero Then
+            WELNERIO.HTIO_SDK.uart_Close(hPort)
+            hPort = IntPtr.Zero
+        End If
         MyBase.Dispose(disposing)
     End Sub
 

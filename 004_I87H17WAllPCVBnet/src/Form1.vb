@@ -144,13 +144,15 @@ Public Class Form1
 
         ' uart_Open reports failure as -1.
         If (hPort = -1) Then
-            Show_CmdStatus("Open Com" & port & " NG (ErrCode:" & ret & ")")
+            Show_CmdStatus("Open Com" & port & " NG (ErrCode:" & hPort.ToString & ")")
 
         Else
             Show_CmdStatus("Open Com" & port & " OK")
 
             ' Lock the settings while the port is open, so port, baudrate, iAddr and the checksum
-            ' mode stay the same as the values the handle was opened with.
+            ' mode stay the same as the values the handle was opened with. Open stays off until
+            ' the port is closed, so the open handle is not overwritten.
+            btnOpen.Enabled = False
             m_CP.Enabled = False
             m_BR.Enabled = False
             m_Addr.Enabled = False
@@ -159,10 +161,12 @@ Public Class Form1
             m_Disable.Enabled = False
             m_Enable.Enabled = False
 
-            ' The backplane address is only worked out here, when the port opens. For example,
-            ' slot 3 gives iAddr 259. A serial port keeps the value picked from m_Addr.
+            ' The address is worked out here, when the port opens. For example, slot 3 on the
+            ' backplane gives iAddr 259; a serial port takes the value picked from m_Addr.
             If port = BACKPLANE_PORT Then
                 iAddr = islot + 256
+            Else
+                iAddr = m_Addr.SelectedIndex
             End If
 
         End If
@@ -181,9 +185,12 @@ Public Class Form1
             Show_CmdStatus("Close Com" & port & " OK")
             hPort = IntPtr.Zero
 
+            btnOpen.Enabled = True
             m_CP.Enabled = True
             m_BR.Enabled = True
             m_Addr.Enabled = True
+            ' Enables the Address or the Slot list, whichever the selected port uses.
+            m_CP_SelectedIndexChanged(Nothing, Nothing)
             m_TO.Enabled = True
 
             m_Disable.Enabled = True

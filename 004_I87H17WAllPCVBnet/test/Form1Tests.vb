@@ -43,10 +43,19 @@ Public Class Form1Tests
         File.WriteAllText(ModuleFile, "address 258" + vbLf + "name I-87H17W" + vbLf)
         CType(Find("m_Slot"), ComboBox).SelectedIndex = 2
         Assert.Equal("Open Com1 OK", Status("btnOpen"))
+        Click("btnOpen")
         Assert.StartsWith("I-87H17W", Status("btnGetName"))
         Assert.Equal("Close Com1 OK", Status("btnClose"))
         Assert.Equal("Close Com1 NG", Status("btnClose"))
         Assert.Equal("hart_GetModuleName NG (ErrCode=8)", Status("btnGetName"))
+        Assert.True(Find("m_Slot").Enabled)
+        Assert.False(Find("m_Addr").Enabled)
+
+        ' A serial port then takes the address list's 0, not the slot's 258.
+        File.WriteAllText(ModuleFile, "address 0" + vbLf + "name I-87H17W" + vbLf)
+        CType(Find("m_CP"), ComboBox).SelectedIndex = 2
+        Assert.Equal("Open Com3 OK", Status("btnOpen"))
+        Assert.StartsWith("I-87H17W", Status("btnGetName"))
     End Sub
 
     <Fact>

@@ -120,6 +120,12 @@ public class Form1 : System.Windows.Forms.Form
                     components.Dispose();
                 }
             }
+            // A port left open when the form closes is closed with it.
+            if (hPort != IntPtr.Zero)
+            {
+                HTIO_SDK.uart_Close(hPort);
+                hPort = IntPtr.Zero;
+            }
             base.Dispose( disposing );
         }
 
@@ -1022,6 +1028,11 @@ public class Form1 : System.Windows.Forms.Form
                  // ranges never overlap. The value is fixed at open time, so changing the slot
                  // later has no effect until the port is reopened.
                  iAddr = (short)(islot + 256);
+              }
+              else
+              {
+                 // A serial port takes the address picked in the Address list.
+                 iAddr = (short)m_Addr.SelectedIndex;
               }
           }
           else

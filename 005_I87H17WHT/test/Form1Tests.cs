@@ -73,6 +73,13 @@ namespace I87H17W_HT.Tests
             Assert.Equal("Cmd_Status :  Close Com0 OK", Status);
             Click("btn_ReadSingleVal");
             Assert.Equal("Error", Get<TextBox>("m_SCH").Text);
+
+            // A serial port then takes the address list's 0, not the slot's 259.
+            File.WriteAllText(ModuleFile, "address 0\nch 12 12 12 12 12 12 12 12\n");
+            Get<ComboBox>("m_CP").SelectedIndex = 3;
+            Click("btnOpen");
+            Click("btn_ReadSingleVal");
+            Assert.Equal("Cmd_Status :  Read AI Float Value OK", Status);
         }
 
         [Fact]
