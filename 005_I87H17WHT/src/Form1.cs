@@ -310,7 +310,7 @@ public class Form1 : System.Windows.Forms.Form
             this.m_Enable.TabIndex = 10;
             this.m_Enable.TabStop = false;
             this.m_Enable.Text = "Enable";
-            this.m_Enable.CheckedChanged += new System.EventHandler(this.radioButton1_CheckedChanged);
+            this.m_Enable.CheckedChanged += new System.EventHandler(this.m_Enable_CheckedChanged);
             // 
             // m_Disable
             // 
@@ -320,7 +320,7 @@ public class Form1 : System.Windows.Forms.Form
             this.m_Disable.Size = new System.Drawing.Size(69, 19);
             this.m_Disable.TabIndex = 11;
             this.m_Disable.Text = "Disable";
-            this.m_Disable.CheckedChanged += new System.EventHandler(this.radioButton2_CheckedChanged);
+            this.m_Disable.CheckedChanged += new System.EventHandler(this.m_Disable_CheckedChanged);
             // 
             // btnOpen
             // 
@@ -943,14 +943,14 @@ public class Form1 : System.Windows.Forms.Form
             m_SCH.Text = "00.000";
         }
 
-        private void radioButton1_CheckedChanged(object sender, System.EventArgs e)
+        private void m_Enable_CheckedChanged(object sender, System.EventArgs e)
         {
             // Set to 1 when Enable is chosen and 0 for Disable, and passed to every SDK call as
             // the checksum flag.
             ichksum = 1;
         }
 
-        private void radioButton2_CheckedChanged(object sender, System.EventArgs e)
+        private void m_Disable_CheckedChanged(object sender, System.EventArgs e)
         {
             ichksum = 0;
         }
