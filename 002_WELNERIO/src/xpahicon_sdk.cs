@@ -42,7 +42,7 @@ namespace WELNERIO
 		/// <summary>
 		/// Written as 0xFFFD, so it equals 65533 and is a positive int, not a negative code.
 		/// </summary>
-		public const int ComInUseOrInvalid_Err = (unchecked((int)0xFFFD));
+		public const int ComInUseOrInvalid_Err = 0xFFFD;
 		/// <summary>
 		/// UART errors are offset from this base, so for example _PAC_ERR_UART_READ_TIMEOUT is
 		/// 0x14000 + 2 = 0x14002.
@@ -60,14 +60,14 @@ namespace WELNERIO
 		/// <summary>
 		/// Slot identifiers start at 0x100, so slot n is 0x100 + n, for example SLOT3 = 0x103.
 		/// </summary>
-		public const int SLOT0 = (unchecked((int)0x100));
-		public const int SLOT1 = (unchecked((int)0x101));
-		public const int SLOT2 = (unchecked((int)0x102));
-		public const int SLOT3 = (unchecked((int)0x103));
-		public const int SLOT4 = (unchecked((int)0x104));
-		public const int SLOT5 = (unchecked((int)0x105));
-		public const int SLOT6 = (unchecked((int)0x106));
-		public const int SLOT7 = (unchecked((int)0x107));
+		public const int SLOT0 = 0x100;
+		public const int SLOT1 = 0x101;
+		public const int SLOT2 = 0x102;
+		public const int SLOT3 = 0x103;
+		public const int SLOT4 = 0x104;
+		public const int SLOT5 = 0x105;
+		public const int SLOT6 = 0x106;
+		public const int SLOT7 = 0x107;
 
 
 		// API functions declaration.

@@ -357,7 +357,7 @@ Public Class Form1
                 ' Rdatalen counts the two response-code bytes as well as the data, so the data
                 ' runs from index 0 to Rdatalen - 3. For example, Rdatalen 0x0D = 13 gives data(0)
                 ' to data(10), which is 11 bytes. When Rdatalen is 2, the loop does not run.
-                For i As Integer = 0 To CInt(HartFrame.objHTRecvFrame.Rdatalen - 3)
+                For i As Integer = 0 To HartFrame.objHTRecvFrame.Rdatalen - 3
                     result = result + "0x" + HartFrame.objHTRecvFrame.data(i).ToString("X02").ToUpper + "_"
                 Next
 
@@ -373,7 +373,7 @@ Public Class Form1
 
                 ' Same length rule as the long-address branch: Rdatalen minus the two
                 ' response-code bytes.
-                For i As Integer = 0 To CInt(HartFrame.objHTRecvFrame.Rdatalen - 3)
+                For i As Integer = 0 To HartFrame.objHTRecvFrame.Rdatalen - 3
                     result = result + "0x" + HartFrame.objHTRecvFrame.data(i).ToString("X02").ToUpper + "_"
                 Next
 

@@ -959,7 +959,7 @@ public class Form1 : System.Windows.Forms.Form
         {         
           // The combo lists COM0..COM255 in order, so the selected index is the port number
           // itself. Index 0 is the backplane, which enables Slot; any other port enables Address.
-          port = (byte)(m_CP.SelectedIndex + 0);
+          port = (byte)m_CP.SelectedIndex;
           if(port == BACKPLANE_PORT)
           {
              m_Addr.Enabled = false;
@@ -1075,7 +1075,7 @@ public class Form1 : System.Windows.Forms.Form
             // Only dataFormat 2 reads the hex value; formats 0 and 1 read the float.
             if (dataFormat < 2)
             {
-                ret = (int)HTIO_SDK.hart_ReadChfVal(hPort, iAddr, ichannel, ref msg, ichksum, iTimeout);
+                ret = HTIO_SDK.hart_ReadChfVal(hPort, iAddr, ichannel, ref msg, ichksum, iTimeout);
                 // Return codes 19 and 20 are treated like 0: the value is still shown and the
                 // status reads OK. Every read in this form uses the same three accepted codes, so
                 // a change here should be made in all of them.
@@ -1095,7 +1095,7 @@ public class Form1 : System.Windows.Forms.Form
             }
             else
             {
-                ret = (int)HTIO_SDK.hart_ReadChhVal(hPort, iAddr, ichannel, ref msg2, ichksum, iTimeout);
+                ret = HTIO_SDK.hart_ReadChhVal(hPort, iAddr, ichannel, ref msg2, ichksum, iTimeout);
                 if((ret != 0)&&(ret != 19)&&(ret != 20))
                 {
                     Show_CmdStatus("Read AI Hex Value NG !! (ErrCode=" + ret + ")");
@@ -1135,7 +1135,7 @@ public class Form1 : System.Windows.Forms.Form
             {
                 // Here msg must hold at least MAX_CHANNEL (8) entries, because the display loops
                 // index it up to 7.
-                ret = (int)HTIO_SDK.hart_ReadAllfVal(hPort, iAddr, msg, ichksum, iTimeout);
+                ret = HTIO_SDK.hart_ReadAllfVal(hPort, iAddr, msg, ichksum, iTimeout);
                 if((ret != 0)&&(ret != 19)&&(ret != 20))
                 {
                     // An early return leaves the Max and Min boxes showing results from the
@@ -1196,7 +1196,7 @@ public class Form1 : System.Windows.Forms.Form
                 
 
                 //Max
-                ret = (int)HTIO_SDK.hart_ReadAllChHLfVal(hPort, iAddr, HISTATE, msg, ichksum, iTimeout);
+                ret = HTIO_SDK.hart_ReadAllChHLfVal(hPort, iAddr, HISTATE, msg, ichksum, iTimeout);
                 if((ret != 0)&&(ret != 19)&&(ret != 20))
                 {
                     Show_CmdStatus("Read All AI Hi Float Value NG (ErrCode=" + ret + ")");
@@ -1250,7 +1250,7 @@ public class Form1 : System.Windows.Forms.Form
                 }
 
                 //Min
-                ret = (int)HTIO_SDK.hart_ReadAllChHLfVal(hPort, iAddr, LOSTATE, msg, ichksum, iTimeout);
+                ret = HTIO_SDK.hart_ReadAllChHLfVal(hPort, iAddr, LOSTATE, msg, ichksum, iTimeout);
                 if((ret != 0)&&(ret != 19)&&(ret != 20))
                 {
                     Show_CmdStatus("Read All AI Low Float Value NG (ErrCode=" + ret + ")");
@@ -1307,7 +1307,7 @@ public class Form1 : System.Windows.Forms.Form
             }
             else
             {
-                ret = (int)HTIO_SDK.hart_ReadAllhVal(hPort, iAddr, msg2, ichksum, iTimeout);
+                ret = HTIO_SDK.hart_ReadAllhVal(hPort, iAddr, msg2, ichksum, iTimeout);
                 if((ret != 0)&&(ret != 19)&&(ret != 20))
                 {
                     Show_CmdStatus("Read All AI Hex Value NG (ErrCode=" + ret + ")");
@@ -1350,7 +1350,7 @@ public class Form1 : System.Windows.Forms.Form
                 }
 
                 //Max
-                ret = (int)HTIO_SDK.hart_ReadAllChHLhVal(hPort, iAddr, HISTATE, msg2, ichksum, iTimeout);
+                ret = HTIO_SDK.hart_ReadAllChHLhVal(hPort, iAddr, HISTATE, msg2, ichksum, iTimeout);
                 if((ret != 0)&&(ret != 19)&&(ret != 20))
                 {
                     Show_CmdStatus("Read All AI Hi Hex Value NG (ErrCode=" + ret + ")");
@@ -1393,7 +1393,7 @@ public class Form1 : System.Windows.Forms.Form
                 }
 
                 //Min
-                ret = (int)HTIO_SDK.hart_ReadAllChHLhVal(hPort, iAddr, LOSTATE, msg2, ichksum, iTimeout);
+                ret = HTIO_SDK.hart_ReadAllChHLhVal(hPort, iAddr, LOSTATE, msg2, ichksum, iTimeout);
                 if((ret != 0)&&(ret != 19)&&(ret != 20))
                 {
                     Show_CmdStatus("Read All AI Low Hex Value NG (ErrCode=" + ret + ")");
@@ -1443,7 +1443,7 @@ public class Form1 : System.Windows.Forms.Form
         {
             // HISTATE (1) selects the stored maximums and LOSTATE (0) the minimums, both here and
             // in the ReadAllChHL calls.
-            ret = (int)HTIO_SDK.hart_ClrAllChHLVal(hPort, iAddr, HISTATE, ichksum, iTimeout);
+            ret = HTIO_SDK.hart_ClrAllChHLVal(hPort, iAddr, HISTATE, ichksum, iTimeout);
             // Unlike the reads, clearing accepts only 0, so a 19 or 20 here counts as a failure.
             // The maximum is cleared before the minimum; if the first call fails the second is
             // never sent, and the text boxes keep their old values.
@@ -1453,7 +1453,7 @@ public class Form1 : System.Windows.Forms.Form
                 return;
             }
 
-            ret = (int)HTIO_SDK.hart_ClrAllChHLVal(hPort, iAddr, LOSTATE, ichksum, iTimeout);
+            ret = HTIO_SDK.hart_ClrAllChHLVal(hPort, iAddr, LOSTATE, ichksum, iTimeout);
             if (ret != 0)
             {
                 Show_CmdStatus("Clear All Min Value NG !! (ErrCode=" + ret + ")");
