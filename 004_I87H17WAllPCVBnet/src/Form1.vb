@@ -302,7 +302,7 @@ Public Class Form1
     '*********************************************************************************
     Private Sub btn_hart_Send_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_hart_Send.Click
 
-        Dim iReqAckTO As Byte
+        Dim ch As Byte
 
         'tx : 0x05 0x02 0x80 0x00 0x00
         HartFrame.objHTSendFrame.preamble = &H5
@@ -314,7 +314,7 @@ Public Class Form1
         HartFrame.objHTSendFrame.cmd = 0
         HartFrame.objHTSendFrame.SdataLen = 0
 
-        ret = WELNERIO.HTIO_SDK.hart_Send(hPort, iAddr, HartFrame.objHTSendFrame, iReqAckTO, _
+        ret = WELNERIO.HTIO_SDK.hart_Send(hPort, iAddr, HartFrame.objHTSendFrame, ch, _
                                              ichksum, iTimeout)
 
         If ret <> 0 Then
@@ -330,9 +330,9 @@ Public Class Form1
     '*********************************************************************************
     Private Sub btn_hart_Recv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_hart_Recv.Click
 
-        Dim iRecvTO As Byte
+        Dim ch As Byte
         Dim result As String
-        ret = WELNERIO.HTIO_SDK.hart_Recv(hPort, iAddr, HartFrame.objHTRecvFrame, iRecvTO, ichksum, _
+        ret = WELNERIO.HTIO_SDK.hart_Recv(hPort, iAddr, HartFrame.objHTRecvFrame, ch, ichksum, _
                                              iTimeout)
 
         If ret <> 0 Then
