@@ -164,7 +164,7 @@ Public Class Form1
             ' The address is worked out here, when the port opens. For example, slot 3 on the
             ' backplane gives iAddr 259; a serial port takes the value picked from m_Addr.
             If port = BACKPLANE_PORT Then
-                iAddr = islot + 256
+                iAddr = islot + WELNERIO.HTIO_SDK.SLOT0
             Else
                 iAddr = m_Addr.SelectedIndex
             End If
@@ -510,7 +510,7 @@ Public Class Form1
         Dim MaxHold As Byte
         ' A MaxHold of 0 picks the low held values, which matches how the read handlers label 0 as
         ' "Lo" and nonzero as "Hi".
-        MaxHold = 0
+        MaxHold = LOSTATE
         ret = WELNERIO.HTIO_SDK.hart_ClrAllChHLVal(hPort, iAddr, MaxHold, ichksum, iTimeout)
         If ret <> 0 Then
             Show_CmdStatus("hart_ClrAllChHLVal NG (ErrCode=" + ret.ToString + ")")
@@ -522,7 +522,7 @@ Public Class Form1
         Dim ch, MaxHold As Byte
         ' Fixed at channel 0. Channels run 0 to MAX_CHANNEL - 1.
         ch = 0
-        MaxHold = 0
+        MaxHold = LOSTATE
         ret = WELNERIO.HTIO_SDK.hart_ClrChHLVal(hPort, iAddr, MaxHold, ch, ichksum, iTimeout)
         If ret <> 0 Then
             Show_CmdStatus("hart_ClrChHLVal NG (ErrCode=" + ret.ToString + ")")
@@ -534,14 +534,14 @@ Public Class Form1
         Dim ch, MaxHold As Byte
         ch = 0
         Dim val As Single
-        MaxHold = 0
+        MaxHold = LOSTATE
         val = 0.0
         ret = WELNERIO.HTIO_SDK.hart_ReadChHLfVal(hPort, iAddr, MaxHold, ch, val, ichksum, iTimeout)
 
         ' Return codes 19 and 20 are not treated as errors. The value is still shown, just as for
         ' 0.
-        If ret <> 0 And ret <> 19 And _
-           ret <> 20 Then
+        If ret <> 0 And ret <> WELNERIO.HTIO_SDK._UnderInputRange And _
+           ret <> WELNERIO.HTIO_SDK._ExceedInputRange Then
             Show_CmdStatus("hart_ReadChHLfVal NG (ErrCode=" + ret.ToString + ")")
         Else
             If (MaxHold > 0) Then
@@ -554,13 +554,13 @@ Public Class Form1
     Private Sub btnReadChHLhVal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReadChHLhVal.Click
         Dim ch, MaxHold As Byte
         ch = 0
-        MaxHold = 0
+        MaxHold = LOSTATE
         Dim val As UInt16
         val = 0
         ret = WELNERIO.HTIO_SDK.hart_ReadChHLhVal(hPort, iAddr, MaxHold, ch, val, ichksum, iTimeout)
 
-        If ret <> 0 And ret <> 19 And _
-           ret <> 20 Then
+        If ret <> 0 And ret <> WELNERIO.HTIO_SDK._UnderInputRange And _
+           ret <> WELNERIO.HTIO_SDK._ExceedInputRange Then
             Show_CmdStatus("hart_ReadChHLhVal NG (ErrCode=" + ret.ToString + ")")
         Else
             If (MaxHold > 0) Then
@@ -574,11 +574,11 @@ Public Class Form1
         Dim MaxHold As Byte
         ' Upper bound 7 gives 8 elements, one per channel, matching MAX_CHANNEL.
         Dim val(7) As Single
-        MaxHold = 0
+        MaxHold = LOSTATE
         ret = WELNERIO.HTIO_SDK.hart_ReadAllChHLfVal(hPort, iAddr, MaxHold, val, ichksum, iTimeout)
         ' As in the single-channel reads, 19 and 20 still show the values.
-        If ret <> 0 And ret <> 19 And _
-        ret <> 20 Then
+        If ret <> 0 And ret <> WELNERIO.HTIO_SDK._UnderInputRange And _
+        ret <> WELNERIO.HTIO_SDK._ExceedInputRange Then
             Show_CmdStatus("hart_ReadAllChHLfVal NG (ErrCode=" + ret.ToString + ")")
         Else
             Dim result As String
@@ -600,10 +600,10 @@ Public Class Form1
         Dim MaxHold As Byte
         ' Eight raw 16-bit values, one per channel, shown as four hex digits each.
         Dim val(7) As UInt16
-        MaxHold = 0
+        MaxHold = LOSTATE
         ret = WELNERIO.HTIO_SDK.hart_ReadAllChHLhVal(hPort, iAddr, MaxHold, val, ichksum, iTimeout)
-        If ret <> 0 And ret <> 19 And _
-        ret <> 20 Then
+        If ret <> 0 And ret <> WELNERIO.HTIO_SDK._UnderInputRange And _
+        ret <> WELNERIO.HTIO_SDK._ExceedInputRange Then
             Show_CmdStatus("hart_ReadAllChHLhVal NG (ErrCode=" + ret.ToString + ")")
         Else
             Dim result As String
@@ -631,8 +631,8 @@ Public Class Form1
         val = 0.0
         ret = WELNERIO.HTIO_SDK.hart_ReadChfVal(hPort, iAddr, ch, val, ichksum, iTimeout)
         ' 0, 19 and 20 all count as a readable value here.
-        If ret <> 0 And ret <> 19 And _
-       ret <> 20 Then
+        If ret <> 0 And ret <> WELNERIO.HTIO_SDK._UnderInputRange And _
+       ret <> WELNERIO.HTIO_SDK._ExceedInputRange Then
             Show_CmdStatus("hart_ReadChfVal NG (ErrCode=" + ret.ToString + ")")
         Else
             Show_CmdStatus("hart_ReadChfVal OK (CH" + ch.ToString + "_LoVal: " + val.ToString("f3") + ")")
@@ -644,8 +644,8 @@ Public Class Form1
         ch = 0
         val = 0
         ret = WELNERIO.HTIO_SDK.hart_ReadChhVal(hPort, iAddr, ch, val, ichksum, iTimeout)
-        If ret <> 0 And ret <> 19 And _
-       ret <> 20 Then
+        If ret <> 0 And ret <> WELNERIO.HTIO_SDK._UnderInputRange And _
+       ret <> WELNERIO.HTIO_SDK._ExceedInputRange Then
             Show_CmdStatus("hart_ReadChhVal NG (ErrCode=" + ret.ToString + ")")
         Else
             Show_CmdStatus("hart_ReadChhVal OK (CH" + ch.ToString + "_LoVal: " + val.ToString("X04") + ")")
@@ -658,8 +658,8 @@ Public Class Form1
         ' Eight elements, one per channel, filled by hart_ReadAllfVal.
         Dim val(7) As Single
         ret = WELNERIO.HTIO_SDK.hart_ReadAllfVal(hPort, iAddr, val, ichksum, iTimeout)
-        If ret <> 0 And ret <> 19 And _
-        ret <> 20 Then
+        If ret <> 0 And ret <> WELNERIO.HTIO_SDK._UnderInputRange And _
+        ret <> WELNERIO.HTIO_SDK._ExceedInputRange Then
             Show_CmdStatus("hart_ReadAllfVal NG (ErrCode=" + ret.ToString + ")")
         Else
             Dim result As String
@@ -680,8 +680,8 @@ Public Class Form1
         ' Eight raw 16-bit values, one per channel. For example, 4660 shows as "1234".
         Dim val(7) As UInt16
         ret = WELNERIO.HTIO_SDK.hart_ReadAllhVal(hPort, iAddr, val, ichksum, iTimeout)
-        If ret <> 0 And ret <> 19 And _
-        ret <> 20 Then
+        If ret <> 0 And ret <> WELNERIO.HTIO_SDK._UnderInputRange And _
+        ret <> WELNERIO.HTIO_SDK._ExceedInputRange Then
             Show_CmdStatus("hart_ReadAllhVal NG (ErrCode=" + ret.ToString + ")")
         Else
             Dim result As String

@@ -1027,7 +1027,7 @@ public class Form1 : System.Windows.Forms.Form
                  // slot 1 gives 257. This keeps it above the 0..255 serial addresses, so those two
                  // ranges never overlap. The value is fixed at open time, so changing the slot
                  // later has no effect until the port is reopened.
-                 iAddr = (short)(islot + 256);
+                 iAddr = (short)(islot + HTIO_SDK.SLOT0);
               }
               else
               {
@@ -1079,7 +1079,7 @@ public class Form1 : System.Windows.Forms.Form
                 // Return codes 19 and 20 are treated like 0: the value is still shown and the
                 // status reads OK. Every read in this form uses the same three accepted codes, so
                 // a change here should be made in all of them.
-                if((ret != 0)&&(ret != 19)&&(ret != 20))
+                if((ret != 0)&&(ret != HTIO_SDK._UnderInputRange)&&(ret != HTIO_SDK._ExceedInputRange))
                 {
                     Show_CmdStatus("Read AI Float Value NG (ErrCode=" + ret + ")");
                     m_SCH.Text = ("Error");
@@ -1096,7 +1096,7 @@ public class Form1 : System.Windows.Forms.Form
             else
             {
                 ret = HTIO_SDK.hart_ReadChhVal(hPort, iAddr, ichannel, ref msg2, ichksum, iTimeout);
-                if((ret != 0)&&(ret != 19)&&(ret != 20))
+                if((ret != 0)&&(ret != HTIO_SDK._UnderInputRange)&&(ret != HTIO_SDK._ExceedInputRange))
                 {
                     Show_CmdStatus("Read AI Hex Value NG !! (ErrCode=" + ret + ")");
                     m_SCH.Text = ("Error");
@@ -1136,7 +1136,7 @@ public class Form1 : System.Windows.Forms.Form
                 // Here msg must hold at least MAX_CHANNEL (8) entries, because the display loops
                 // index it up to 7.
                 ret = HTIO_SDK.hart_ReadAllfVal(hPort, iAddr, msg, ichksum, iTimeout);
-                if((ret != 0)&&(ret != 19)&&(ret != 20))
+                if((ret != 0)&&(ret != HTIO_SDK._UnderInputRange)&&(ret != HTIO_SDK._ExceedInputRange))
                 {
                     // An early return leaves the Max and Min boxes showing results from the
                     // previous read, so the columns can come from different reads.
@@ -1197,7 +1197,7 @@ public class Form1 : System.Windows.Forms.Form
 
                 //Max
                 ret = HTIO_SDK.hart_ReadAllChHLfVal(hPort, iAddr, HISTATE, msg, ichksum, iTimeout);
-                if((ret != 0)&&(ret != 19)&&(ret != 20))
+                if((ret != 0)&&(ret != HTIO_SDK._UnderInputRange)&&(ret != HTIO_SDK._ExceedInputRange))
                 {
                     Show_CmdStatus("Read All AI Hi Float Value NG (ErrCode=" + ret + ")");
                     return;
@@ -1251,7 +1251,7 @@ public class Form1 : System.Windows.Forms.Form
 
                 //Min
                 ret = HTIO_SDK.hart_ReadAllChHLfVal(hPort, iAddr, LOSTATE, msg, ichksum, iTimeout);
-                if((ret != 0)&&(ret != 19)&&(ret != 20))
+                if((ret != 0)&&(ret != HTIO_SDK._UnderInputRange)&&(ret != HTIO_SDK._ExceedInputRange))
                 {
                     Show_CmdStatus("Read All AI Low Float Value NG (ErrCode=" + ret + ")");
                     return;
@@ -1308,7 +1308,7 @@ public class Form1 : System.Windows.Forms.Form
             else
             {
                 ret = HTIO_SDK.hart_ReadAllhVal(hPort, iAddr, msg2, ichksum, iTimeout);
-                if((ret != 0)&&(ret != 19)&&(ret != 20))
+                if((ret != 0)&&(ret != HTIO_SDK._UnderInputRange)&&(ret != HTIO_SDK._ExceedInputRange))
                 {
                     Show_CmdStatus("Read All AI Hex Value NG (ErrCode=" + ret + ")");
                     return;
@@ -1351,7 +1351,7 @@ public class Form1 : System.Windows.Forms.Form
 
                 //Max
                 ret = HTIO_SDK.hart_ReadAllChHLhVal(hPort, iAddr, HISTATE, msg2, ichksum, iTimeout);
-                if((ret != 0)&&(ret != 19)&&(ret != 20))
+                if((ret != 0)&&(ret != HTIO_SDK._UnderInputRange)&&(ret != HTIO_SDK._ExceedInputRange))
                 {
                     Show_CmdStatus("Read All AI Hi Hex Value NG (ErrCode=" + ret + ")");
                     return;
@@ -1394,7 +1394,7 @@ public class Form1 : System.Windows.Forms.Form
 
                 //Min
                 ret = HTIO_SDK.hart_ReadAllChHLhVal(hPort, iAddr, LOSTATE, msg2, ichksum, iTimeout);
-                if((ret != 0)&&(ret != 19)&&(ret != 20))
+                if((ret != 0)&&(ret != HTIO_SDK._UnderInputRange)&&(ret != HTIO_SDK._ExceedInputRange))
                 {
                     Show_CmdStatus("Read All AI Low Hex Value NG (ErrCode=" + ret + ")");
                     return;
